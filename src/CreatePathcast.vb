@@ -101,7 +101,7 @@ Public Class CreatePathcast
 				.Value = e.PercentCompleteForProgressBar
 			End With
 		End If
-		lbl_Progress.Text = String.Format("Progress: {0} of {1} ({2} Complete)", e.CurrentCount_String, e.TotalCount_String, e(1))
+		lbl_Progress.Text = String.Format("Progress: {0} of {1} ({2} Complete)", e.CurrentCount_String, e.TotalCount_String, e.PercentComplete_String(1))
 
 		If Me.stormTracker.Results IsNot Nothing Then
 			SB.AppendLine("# of Locations in Box: " & Me.stormTracker.Results.Count)

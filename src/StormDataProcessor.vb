@@ -1,5 +1,4 @@
 Imports PSTC_for_GRL3_GR2A.StormTrackingData
-Imports PSTC_for_GRL3_GR2A.StormTrack
 
 ''' <summary>
 ''' Works out storm speed and heading from two timed positions and builds a six-point warning fan
@@ -283,7 +282,7 @@ Public Class StormDataProcessor
         'Points are separated by fifteen min. at a certain bearing and velocity,
         'this is expensive regarding computer resources.
 
-        Dim trackingLatLons As List(Of TrackingLatLon) = Utilities.TrackLocations(currentPos.getLat, currentPos.getLon,
+        Dim trackingLatLons As List(Of StormTrack.TrackingLatLon) = StormTrack.Utilities.TrackLocations(currentPos.getLat, currentPos.getLon,
                     getStormVelocity_MPH, getStormHeading, endurance, offset)
 
         Dim track As String = StormTrack.TrackingLatLon.GetPlaceFileString(trackingLatLons, StormTrack.TrackingLatLon.TimeFormat.LocalTime)
