@@ -1,0 +1,14 @@
+# Sourced by ./start and tests/run: what the program needs from stubs/ under Mono. It builds the
+# user32 stand-in, sends every spelling of user32.dll to it, lets the program's backslash paths
+# work (MONO_IOMAP), puts the browser stand-in first on PATH and makes the program folder, as an
+# install would.
+stubs=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
+mkdir -p "$stubs/user32/lib"
+if [ ! "$stubs/user32/lib/libuser32.so" -nt "$stubs/user32/user32.c" ]; then
+  gcc -shared -fPIC -o "$stubs/user32/lib/libuser32.so" "$stubs/user32/user32.c" -lX11 -lpthread
+fi
+{ sed '/<\/configuration>/d' /etc/mono/config
+  echo "  <dllmap dll=\"i:user32.dll\" target=\"$stubs/user32/lib/libuser32.so\"/>"
+  echo "</configuration>"; } > "$stubs/user32/lib/mono.config"
+export MONO_CONFIG=$stubs/user32/lib/mono.config MONO_IOMAP=all PATH=$stubs/bin:$PATH
+mkdir -p "$HOME/Northwind Addons/PSTC for GRL3 + GR2A"
