@@ -114,6 +114,35 @@ Public Module Harness
         Return menu
     End Function
 
+    ''' <summary>Enables the program choices as a successful activation does.</summary>
+    Public Sub EnableChoices(menu As MainMenu)
+        menu.GR2A.Enabled = True
+        menu.GRL3.Enabled = True
+        menu.GRL2.Enabled = True
+        menu.GRE.Enabled = True
+    End Sub
+
+    ''' <summary>The Main Menu connected to the first viewer of the chosen program.</summary>
+    Public Function ConnectedMainMenu(choice As Func(Of MainMenu, RadioButton)) As MainMenu
+        Dim menu = ShowMainMenu()
+        EnableChoices(menu)
+        choice(menu).Checked = True
+        menu.ConnectToSite.PerformClick()
+        Return menu
+    End Function
+
+    ''' <summary>Puts the default program files in the program folder, as their download does.</summary>
+    Public Sub InstallProgramFiles()
+        For Each file In Directory.GetFiles(Path.Combine(RepositoryFolder, "src", "program_files"))
+            IO.File.Copy(file, ProgramFolder & Path.GetFileName(file), True)
+        Next
+        IO.File.Delete(ProgramFolder & "pstc_location_database.bin")
+    End Sub
+
+    Public Function Placefile() As String
+        Return IO.File.ReadAllText(ProgramFolder & "pstc_placefile.txt")
+    End Function
+
     ''' <summary>
     ''' PSTC.Tests.exe try: starts the program as its start command does and, once the Main Menu is
     ''' up, enables the four program choices as a successful activation does, so that a person can
@@ -129,10 +158,7 @@ Public Module Harness
             Sub()
                 Dim menu = Application.OpenForms.OfType(Of MainMenu).FirstOrDefault()
                 If menu Is Nothing OrElse Not menu.Visible Then Return
-                menu.GR2A.Enabled = True
-                menu.GRL3.Enabled = True
-                menu.GRL2.Enabled = True
-                menu.GRE.Enabled = True
+                EnableChoices(menu)
                 timer.Stop()
             End Sub
         timer.Start()

@@ -10,14 +10,6 @@ Public Class ViewerTests
         Viewer("stop all")
     End Sub
 
-    ''' <summary>Enables the program choices as a successful activation does.</summary>
-    Friend Shared Sub EnableChoices(menu As MainMenu)
-        menu.GR2A.Enabled = True
-        menu.GRL3.Enabled = True
-        menu.GRL2.Enabled = True
-        menu.GRE.Enabled = True
-    End Sub
-
     <Fact>
     Public Sub ChooseGR2A_ListsRunningViewer_ConnectEnablesBasicAndAdvancedAndClearsPlacefile()
         Viewer("start gr2analyst ""GR2Analyst - KTLX""")
