@@ -2,15 +2,18 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs each test's body as the program's UI thread: a thread of its own, so that the program's
-''' default form instances (per thread) start fresh, with a message pump, and with message boxes
-''' answered from a queue (OK when it is empty) and their texts kept.
+''' Runs each test's body as the program's UI thread, with a message pump and with message boxes
+''' answered from a queue (OK when it is empty) and their texts kept. The bodies share one thread,
+''' as Mono's WindowsFormsSynchronizationContext posts to the thread that first made one; the forms
+''' a body leaves are disposed after it, so that the next one gets fresh default instances.
 ''' </summary>
 Public Module Harness
     Public Messages As New List(Of String)
     Private answers As New Queue(Of DialogResult)
     Private handled As New HashSet(Of Form)
     Public OnMessage As Action(Of String)
+    Private uiQueue As New Concurrent.BlockingCollection(Of Action)
+    Private uiThread As Thread
 
     Public Sub Answer(ParamArray results As DialogResult())
         For Each r In results
@@ -21,9 +24,8 @@ Public Module Harness
     Public Sub RunUi(body As Action)
         Dim failure As Exception = Nothing
         Dim finished As New ManualResetEventSlim()
-        Dim thread As New Thread(
+        Dim work As Action =
             Sub()
-                SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                 Messages.Clear() : answers.Clear() : OnMessage = Nothing
                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler timer.Tick, AddressOf AnswerMessageBoxes
@@ -33,18 +35,40 @@ Public Module Harness
                 Catch ex As Exception
                     failure = ex
                 End Try
-                finished.Set()
-                timer.Stop()
-                For Each f In Application.OpenForms.Cast(Of Form).ToList
-                    If Not f.InvokeRequired Then f.Hide()
+                timer.Dispose()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(form) Not form.InvokeRequired).ToList
+                    f.Dispose()
                 Next
+                finished.Set()
+            End Sub
+        If uiThread Is Nothing Then
+            uiThread = StartThread(AddressOf RunQueue)
+            Dim ready As New ManualResetEventSlim()
+            uiQueue.Add(AddressOf ready.Set)
+            ready.Wait()
+        End If
+        uiQueue.Add(work)
+        If Not finished.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("The UI thread did not finish.")
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Sub RunQueue()
+        For Each work In uiQueue.GetConsumingEnumerable()
+            work()
+        Next
+    End Sub
+
+    Private Function StartThread(work As Action) As Thread
+        Dim thread As New Thread(
+            Sub()
+                SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                work()
             End Sub)
         thread.IsBackground = True
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
-        If Not finished.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("The UI thread did not finish.")
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-    End Sub
+        Return thread
+    End Function
 
     Private Sub AnswerMessageBoxes(sender As Object, e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form).ToList
@@ -61,7 +85,7 @@ Public Module Harness
     Public Sub WaitUntil(condition As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim limit = DateTime.Now.AddSeconds(seconds)
         While Not condition()
-            If DateTime.Now > limit Then Throw New TimeoutException("Condition not met in " & seconds & " s.")
+            If DateTime.Now > limit Then Throw New TimeoutException("Condition not met in " & seconds & " s; messages: " & String.Join(" | ", Messages))
             Application.DoEvents()
             Thread.Sleep(20)
         End While

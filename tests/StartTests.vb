@@ -10,12 +10,13 @@ Public Class StartTests
                           If Application.OpenForms.OfType(Of SplashScreen).Any(Function(f) f.Visible And Not f.InvokeRequired) Then splashSeen = True
                           Dim menu = Application.OpenForms.OfType(Of MainMenu).FirstOrDefault(Function(f) f.Visible And Not f.InvokeRequired)
                           If menu Is Nothing Then Return
-                          timer.Stop()
+                          If Not menuShown Then choicesEnabled = menu.GR2A.Enabled Or menu.GRL3.Enabled Or menu.GRL2.Enabled Or menu.GRE.Enabled
                           menuShown = True
-                          choicesEnabled = menu.GR2A.Enabled Or menu.GRL3.Enabled Or menu.GRL2.Enabled Or menu.GRE.Enabled
-                          ' Disposing ends the run without the Main Menu's closing, which ends the process.
+                          If Application.OpenForms.OfType(Of SplashScreen).Any(Function(f) f.Visible And Not f.InvokeRequired) Then Return
+                          ' Once the splash is gone, disposing the Main Menu ends the run without its closing,
+                          ' which would end the process.
+                          timer.Stop()
                           menu.Dispose()
-                          Application.ExitThread()
                       End Sub
                   timer.Start()
                   Call New PSTC_for_GRL3_GR2A.My.MyApplication().Run(New String() {})

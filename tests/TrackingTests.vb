@@ -47,4 +47,40 @@ Public Class TrackingTests
                   Assert.Contains("; --- BEGIN STORM TRACK ---", Placefile())
               End Sub)
     End Sub
+    <Fact>
+    Public Sub Advanced_WaitsForVolumeTime_TwoTimedFixesGiveMotion_ButtonsToggleSections_AltNumpadMovesVertex()
+        Dim volume = DateTime.UtcNow.AddMinutes(-5)
+        RunUi(Sub()
+                  Dim menu = ConnectedMainMenu(Function(m) m.GR2A)
+                  OnMessage = Sub(text)
+                                  If text.StartsWith("Please open the Product/Tilt Window") Then Viewer("tilt " & viewerId & " " & volume.ToString("HH:mm:ss"))
+                              End Sub
+                  menu.btn_advanced.PerformClick()
+                  Dim advanced = PSTC_for_GRL3_GR2A.My.MyProject.Forms.PSTC_Advanced
+                  Assert.Contains(Messages, Function(m) m.StartsWith("Please open the Product/Tilt Window"))
+                  WaitUntil(Function() Placefile().Contains("Move Me to Storm"))
+                  Key("alt+z")
+                  WaitUntil(Function() advanced.group_SMV.Enabled)
+                  Assert.Equal(volume.ToString("HH:mm:ss"), CDate(advanced.lbl_currentTime.Text).ToString("HH:mm:ss"))
+                  ' The earlier volume, 15 minutes before, with the storm about 10 km to the south-west.
+                  Viewer("tilt " & viewerId & " " & volume.AddMinutes(-15).ToString("HH:mm:ss"))
+                  Viewer("cursor " & viewerId & " 35.4040 -97.5944")
+                  WaitUntil(Function() Placefile().Contains("Move Me to Previous Position"))
+                  Key("alt+x")
+                  WaitUntil(Function() advanced.btn_Pathcast.Enabled And Not advanced.GetCursorLatLon.Enabled)
+                  Assert.InRange(advanced.stormMotion.Value, 220, 230)
+                  advanced.units.Text = "km/h"
+                  Assert.InRange(advanced.stormVelocity.Value, 38, 42)
+                  Assert.DoesNotContain("BEGIN POLYGON", Placefile())
+                  advanced.btn_Polygon.PerformClick()
+                  advanced.btn_StormTrack.PerformClick()
+                  Assert.Contains("; --- BEGIN POLYGON ---", Placefile())
+                  Assert.Contains("; --- BEGIN 15-MIN POINTS ---", Placefile())
+                  Viewer("cursor " & viewerId & " 35.6 -97.3")
+                  Key("alt+KP_1")
+                  WaitUntil(Function() Placefile().Contains("Text: 35.6, -97.3, 1, 1"))
+                  advanced.btn_StormTrack.PerformClick()
+                  Assert.DoesNotContain("BEGIN STORM TRACK", Placefile())
+              End Sub)
+    End Sub
 End Class
