@@ -15,7 +15,7 @@ Public Class ProductValidator
     ''' The trailing backslash is needed because writeLicense appends the file name with &amp;
     ''' rather than Path.Combine.
     ''' </summary>
-    Dim ProgramFolder As String = Path.Combine(MyDocuments, "Sample Vendor\PSTC for GRL3 + GR2A\")
+    Dim ProgramFolder As String = Path.Combine(MyDocuments, "Northwind Addons\PSTC for GRL3 + GR2A\")
 
     Dim ProgramServer As String
 

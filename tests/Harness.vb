@@ -12,6 +12,8 @@ Public Module Harness
     Private answers As New Queue(Of DialogResult)
     Private handled As New HashSet(Of Form)
     Public OnMessage As Action(Of String)
+    ''' <summary>The file that the next file dialog opens.</summary>
+    Public FileToOpen As String
     Private uiQueue As New Concurrent.BlockingCollection(Of Action)
     Private uiThread As Thread
 
@@ -26,7 +28,7 @@ Public Module Harness
         Dim finished As New ManualResetEventSlim()
         Dim work As Action =
             Sub()
-                Messages.Clear() : answers.Clear() : OnMessage = Nothing
+                Messages.Clear() : answers.Clear() : OnMessage = Nothing : FileToOpen = Nothing
                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler timer.Tick, AddressOf AnswerMessageBoxes
                 timer.Start()
@@ -72,6 +74,11 @@ Public Module Harness
 
     Private Sub AnswerMessageBoxes(sender As Object, e As EventArgs)
         For Each f In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name = "DialogForm" AndAlso f.Visible AndAlso FileToOpen IsNot Nothing Then
+                f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileToOpen
+                FileToOpen = Nothing
+                f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+            End If
             If f.GetType.Name <> "MessageBoxForm" OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
             handled.Add(f)
             Dim text = CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
