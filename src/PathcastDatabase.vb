@@ -81,7 +81,7 @@ Public Class PathcastDatabase
         If overwrite Then DataGridView1.Rows.Clear()
 
         Try
-            Dim CsvParser As New TextFieldParser(FilePath)
+            Using CsvParser As New TextFieldParser(FilePath)
             CsvParser.Delimiters = New String() {","}
 
             While Not CsvParser.EndOfData
@@ -100,6 +100,7 @@ Public Class PathcastDatabase
 
                 ProgressBar.Increment(1)
             End While
+            End Using
 
             numOfRecords.Text = "Total Records: " & FormatNumber(DataGridView1.Rows.Count - 1, 0)
 
