@@ -39,6 +39,10 @@ Public Class TrackingTests
                   Assert.Contains("; --- BEGIN POLYGON ---", text)
                   Assert.Contains("Text: 0, -30, 1, Move Me to 15 min ago", text)
                   Assert.Contains("; --- BEGIN 15-MIN POINTS ---", text)
+                  ' ETA labels in the user's time format, every 15 minutes from the locked time.
+                  Dim locked = CDate(basic.lbl_currentTime.Text)
+                  Assert.Contains("Text: 25, -30, 1, " & locked.AddMinutes(15).ToString("HHmm") & ", Estimated Position @ ", text)
+                  Assert.Contains("Text: 25, -30, 1, " & locked.AddMinutes(60).ToString("HHmm") & ", Estimated Position @ ", text)
                   Assert.Matches("Line: 2, 1,\r?\n35.4676, -97.5164", text)
                   Answer(DialogResult.No)
                   Key("alt+x")
