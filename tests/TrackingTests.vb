@@ -44,11 +44,14 @@ Public Class TrackingTests
                   Assert.Contains("Text: 25, -30, 1, " & locked.AddMinutes(15).ToString("HHmm") & ", Estimated Position @ ", text)
                   Assert.Contains("Text: 25, -30, 1, " & locked.AddMinutes(60).ToString("HHmm") & ", Estimated Position @ ", text)
                   Assert.Matches("Line: 2, 1,\r?\n35.4676, -97.5164", text)
-                  Answer(DialogResult.No)
+                  Answer(DialogResult.Yes)
                   Key("alt+x")
                   WaitUntil(Function() Messages.Contains("Data Processor complete. Would you like to run a pathcast calculation?"))
                   Assert.DoesNotContain("TEMPORARY MARKER", Placefile())
                   Assert.Contains("; --- BEGIN STORM TRACK ---", Placefile())
+                  ' Yes starts the pathcast on the same motion.
+                  Dim pathcast = PSTC_for_GRL3_GR2A.My.MyProject.Forms.CreatePathcast
+                  WaitUntil(Function() pathcast.TextBox1.Text.StartsWith(locked.AddSeconds(90).ToString("HHmm") & "  Oklahoma City"), 60)
               End Sub)
     End Sub
     <Fact>
@@ -85,6 +88,10 @@ Public Class TrackingTests
                   WaitUntil(Function() Placefile().Contains("Text: 35.6, -97.3, 1, 1"))
                   advanced.btn_StormTrack.PerformClick()
                   Assert.DoesNotContain("BEGIN STORM TRACK", Placefile())
+                  advanced.typeLine.Checked = True
+                  Assert.Equal({50D, 45D}, {advanced.extent.Value, advanced.fanout.Value})
+                  advanced.typeSingle.Checked = True
+                  Assert.Equal({15D, 15D}, {advanced.extent.Value, advanced.fanout.Value})
               End Sub)
     End Sub
 End Class
