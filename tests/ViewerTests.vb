@@ -22,7 +22,7 @@ Public Class ViewerTests
                   Assert.StartsWith("Successfully connected to", Messages.Last)
                   Assert.True(menu.btn_basic.Enabled)
                   Assert.True(menu.btn_advanced.Enabled)
-                  Assert.Contains("Title: PSTC - GR2Analyst - KTLX", File.ReadAllText(ProgramFolder & "pstc_placefile.txt"))
+                  Assert.Contains("Title: PSTC - GR2Analyst - KTLX", Placefile())
               End Sub)
     End Sub
 
@@ -30,10 +30,7 @@ Public Class ViewerTests
     Public Sub ConnectToGRLevel3_EnablesBasicOnly()
         Viewer("start grlevel3 ""GRLevel3 - KFWS""")
         RunUi(Sub()
-                  Dim menu = ShowMainMenu()
-                  EnableChoices(menu)
-                  menu.GRL3.Checked = True
-                  menu.ConnectToSite.PerformClick()
+                  Dim menu = ConnectedMainMenu(Function(m) m.GRL3)
                   Assert.True(menu.btn_basic.Enabled)
                   Assert.False(menu.btn_advanced.Enabled)
               End Sub)
