@@ -143,7 +143,7 @@ Public NotInheritable Class Utilities
             If speedMPH <= 0 Then Throw New ArgumentOutOfRangeException("Speed In MPH", "Must be a positive value.")
             ' Zero or negative time is rejected, so every projected point has moved from the
             ' origin.
-            If minutes <= 0 Then Throw New ArgumentException("Time In Minutes", "Must be a positive value.")
+            If minutes <= 0 Then Throw New ArgumentException("Must be a positive value.", "Time In Minutes")
 
             'Miles per Minute * Minutes = Distance traveled
             Dim milesTraveled As Double = (speedMPH / 60) * minutes
@@ -281,14 +281,13 @@ Public NotInheritable Class Utilities
         Dim tmpCalcTwo As Double = Math.Cos(DegreesToRadians(Lat1)) * Math.Cos(DegreesToRadians(Lat2)) * Math.Cos(Math.Abs(DegreesToRadians(Lon2) - DegreesToRadians(Lon1)))
         Dim tmpCalc As Double = tmpCalcOne + tmpCalcTwo
         ' The sum is the cosine of the central angle. Rounding can push it just past ±1 for
-        ' identical or opposite points. Such values return 0 instead of reaching the square
-        ' root below, which would yield NaN.
-        If (tmpCalc > 1) OrElse (tmpCalc < -1) Then
+        ' identical or opposite points. Above 1 the distance is 0; below -1 it is taken as -1,
+        ' half the circumference, so Acos below never yields NaN.
+        If (tmpCalc > 1) Then
             retValue = 0
         Else
-            ' This is the arccosine written as an arctangent. When tmpCalc is 0 the Double
-            ' division gives infinity and Atan returns π/2, so no exception is raised.
-            tmpCalc = Math.Atan(((Math.Sqrt(1 - Math.Pow(tmpCalc, 2))) / tmpCalc))
+            ' The central angle in radians, from 0 to π.
+            tmpCalc = Math.Acos(Math.Max(tmpCalc, -1))
 
             ' 111.12 km per degree of arc is 60 nautical miles of 1.852 km each. One degree
             ' gives 111.12 km, about 69.05 miles or exactly 60 nautical miles. Kilometers

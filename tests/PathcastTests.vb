@@ -55,4 +55,42 @@ Public Class PathcastTests
                   WaitUntil(Function() Messages.Contains("Pathcast calculation cancelled"), 60)
               End Sub)
     End Sub
+
+    <Fact>
+    Public Sub PointSweep_EtasCountFromTheStartOfTheRun()
+        RunUi(Sub()
+                  ShowMainMenu()
+                  Dim tracker As New StormTrackingData.StormTracker
+                  tracker.Start(New StormTrackingData.LatLon(35.4676, -97.5164), 10, 45, 25, 60)
+                  WaitUntil(Function() tracker.Results IsNot Nothing, 60)
+                  Assert.Equal(DateTime.Now.Date, tracker.Results(0).ETA.Date)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Rules_DistancesPastAQuarterOfTheGlobe_PolygonsKeepTheirOwnVertices_DatabaseReadInAnyCulture()
+        RunUi(Sub()
+                  ShowMainMenu()
+                  ' A third of the way round the equator: 120 degrees of 111.12 km, 8286 miles.
+                  Assert.InRange(Utilities.GetArcLengthDistance(0, 0, 0, 120), 8280, 8290)
+                  Assert.InRange(StormTrack.Utilities.GetArcLengthDistance(0, 0, 0, 120), 8280, 8290)
+
+                  Dim warning As New StormTrackingData.LatLonPolygon(New StormTrackingData.LatLon(35, -98))
+                  StormTrackingData.LatLonPolygon.AddVertex(warning, 35, -97)
+                  StormTrackingData.LatLonPolygon.AddVertex(warning, 36, -97)
+                  Dim band As New StormTrackingData.LatLonPolygon(New StormTrackingData.LatLon(40, -90))
+                  StormTrackingData.LatLonPolygon.AddVertex(band, 40, -89)
+                  Assert.Equal(3, warning.Polygon.Length)
+                  Assert.True(StormTrackingData.LatLonPolygon.PointIsInPolygon(warning, 35.2, -97.2))
+
+                  Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                  Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                  Try
+                      Dim found = StormTrackingData.USLocations.GetLocationsWithinStatedDistance(New StormTrackingData.LatLon(35.4676, -97.5164), 1)
+                      Assert.Equal("Oklahoma City", found.Single().CityName)
+                  Finally
+                      Threading.Thread.CurrentThread.CurrentCulture = culture
+                  End Try
+              End Sub)
+    End Sub
 End Class

@@ -82,8 +82,7 @@ Namespace StormTrack
 
         ''' <summary>
         ''' Builds three placefile sections from the list, in list order: marker icons, time labels
-        ''' and one track line. The list must hold at least two points, because the average gap
-        ''' below needs at least one interval.
+        ''' and one track line. With a single point the average gap is 0.
         ''' </summary>
         Public Shared Function GetPlaceFileString(tllList As List(Of TrackingLatLon), format As TimeFormat) As String
             Dim sb As New System.Text.StringBuilder
@@ -109,10 +108,10 @@ Namespace StormTrack
                     timespanMinutesList.Add(CInt(ts.TotalMinutes))
                 End If
             Next i
-            ' A one-point list leaves the gap list empty, and Average then throws
-            ' InvalidOperationException. The Double result is rounded into an Integer: gaps of 15
-            ' and 15 give 15, and gaps of 10 and 15 give 12.5, which rounds to 12.
-            averageMinutesBetweenPoints = timespanMinutesList.Average
+            ' A one-point list has no gap, and its average is taken as 0. The Double result is
+            ' rounded into an Integer: gaps of 15 and 15 give 15, and gaps of 10 and 15 give 12.5,
+            ' which rounds to 12.
+            averageMinutesBetweenPoints = timespanMinutesList.DefaultIfEmpty().Average
 
             With sb
                 .AppendLine()
@@ -291,7 +290,7 @@ Namespace StormTrack
             ' These two checks are not caught here, so they reach the caller. A bad bearing is
             ' caught inside GetDestinationLocation instead, which returns Nothing.
             If speedMPH <= 0 Then Throw New ArgumentOutOfRangeException("Speed In MPH", "Must be a positive value.")
-            If minutes <= 0 Then Throw New ArgumentException("Time In Minutes", "Must be a positive value.")
+            If minutes <= 0 Then Throw New ArgumentException("Must be a positive value.", "Time In Minutes")
             ' Distance in miles = speed / 60 × minutes. For example, 45 mph over 20 minutes gives
             ' 15 miles.
             ll = GetDestinationLocation(originLatitudeDegrees, originLongitudeDegrees, bearingDegrees, ((speedMPH / 60) * minutes)) 'determine distanceInMiles
@@ -342,7 +341,8 @@ Namespace StormTrack
                     Dim ts As TimeSpan = newDateTime - originalDT
                     ' Each point is projected from the origin using the total elapsed time, not
                     ' from the previous point, so rounding errors do not build up along the track.
-                    ll = DetermineLocation(originLatitudeDegrees, originLongitudeDegrees, speedKTS, bearingDegrees, ts.TotalMinutes)
+                    ' A heading of 360 (due north) is passed as 0, the form GetDestinationLocation takes.
+                    ll = DetermineLocation(originLatitudeDegrees, originLongitudeDegrees, speedKTS, bearingDegrees Mod 360, ts.TotalMinutes)
                     ' The loop always runs at least once, because minutesDuration is at least 1. A
                     ' successful call therefore never returns Nothing.
                     If tllList Is Nothing Then tllList = New List(Of TrackingLatLon)
@@ -385,12 +385,12 @@ Namespace StormTrack
             ' Spherical law of cosines: this value is the cosine of the central angle between the
             ' two points.
             Dim theArcLength As Double = (Math.Sin(DegreesToRadians(Lat1)) * Math.Sin(DegreesToRadians(Lat2))) + (Math.Cos(DegreesToRadians(Lat1)) * Math.Cos(DegreesToRadians(Lat2)) * Math.Cos(Math.Abs(DegreesToRadians(Lon2) - DegreesToRadians(Lon1))))
-            ' Rounding can push the cosine just past ±1 for identical points. The Sqrt below would
-            ' then return NaN, so the distance is reported as 0 instead.
-            If theArcLength > 1.0 OrElse theArcLength < -1.0 Then
+            ' Rounding can push the cosine just past ±1 for identical or opposite points. Above 1
+            ' the distance is reported as 0; below -1 it is taken as -1, so Acos never yields NaN.
+            If theArcLength > 1.0 Then
                 theDistance = 0
             Else
-                theArcLength = Math.Atan(Math.Sqrt(1 - Math.Pow(theArcLength, 2)) / theArcLength)
+                theArcLength = Math.Acos(Math.Max(theArcLength, -1.0))
                 ' 111.12 km per degree of arc. One degree gives 111.12 km, 69.05 miles or 60
                 ' nautical miles. Kilometers has no case below, so it keeps this value.
                 theDistance = 111.12 * (theArcLength / Math.PI * 180)

@@ -122,7 +122,7 @@ Namespace StormTrackingData
 
     ''' <summary>
     ''' Vertices are held in insertion order. The constructor supplies the first vertex, and
-    ''' AddVertex appends the rest.
+    ''' AddVertex appends the rest. Each polygon keeps its own vertices.
     ''' </summary>
     Public Class LatLonPolygon
 
@@ -130,7 +130,7 @@ Namespace StormTrackingData
             _polygon = {New LatLonPoint(location)}
         End Sub
 
-        Private Shared _polygon() As LatLonPoint
+        Private _polygon() As LatLonPoint
         Public ReadOnly Property Polygon As LatLonPoint()
             Get
                 Return _polygon
@@ -145,15 +145,15 @@ Namespace StormTrackingData
         Public Shared Sub AddVertex(ByRef llp As LatLonPolygon, location As LatLonPoint)
             Try
                 If llp Is Nothing Then Throw New ArgumentNullException("The instance of LatLonPolygon cannot be null.")
-                Dim llpExists = From llPoint As LatLonPoint In _polygon
+                Dim llpExists = From llPoint As LatLonPoint In llp._polygon
                                 Where llPoint.Latitude = location.Latitude AndAlso llPoint.Longitude = location.Longitude
                 If llpExists.Count <> 0 Then Throw New ArgumentException("This LatLonPoint is already defined" & vbCrLf & "in this instance of LatLonPolygon.")
                 Dim polygonList As New List(Of LatLonPoint)
-                For Each llPoint As LatLonPoint In _polygon
+                For Each llPoint As LatLonPoint In llp._polygon
                     polygonList.Add(llPoint)
                 Next llPoint
                 polygonList.Add(location)
-                _polygon = polygonList.ToArray
+                llp._polygon = polygonList.ToArray
             Catch ex As Exception
                 Throw
             End Try
@@ -166,15 +166,15 @@ Namespace StormTrackingData
             Try
                 If llp Is Nothing Then Throw New ArgumentNullException("The instance of LatLonPolygon cannot be null.")
                 If location Is Nothing Then Throw New ArgumentNullException("The location LatLon cannot be null.")
-                Dim llpExists = From llPoint As LatLonPoint In _polygon
+                Dim llpExists = From llPoint As LatLonPoint In llp._polygon
                                 Where llPoint.Latitude = location.Latitude AndAlso llPoint.Longitude = location.Longitude
                 If llpExists.Count <> 0 Then Throw New ArgumentException("This LatLonPoint is already defined" & vbCrLf & "in this instance of LatLonPolygon.")
                 Dim polygonList As New List(Of LatLonPoint)
-                For Each llPoint As LatLonPoint In _polygon
+                For Each llPoint As LatLonPoint In llp._polygon
                     polygonList.Add(llPoint)
                 Next llPoint
                 polygonList.Add(New LatLonPoint(location))
-                _polygon = polygonList.ToArray
+                llp._polygon = polygonList.ToArray
             Catch ex As Exception
                 Throw
             End Try
@@ -186,15 +186,15 @@ Namespace StormTrackingData
         Public Shared Sub AddVertex(ByRef llp As LatLonPolygon, locationLatitude As Double, locationLongitude As Double)
             Try
                 If llp Is Nothing Then Throw New ArgumentNullException("The instance of LatLonPolygon cannot be null.")
-                Dim llpExists = From llPoint As LatLonPoint In _polygon
+                Dim llpExists = From llPoint As LatLonPoint In llp._polygon
                                 Where llPoint.Latitude = locationLatitude AndAlso llPoint.Longitude = locationLongitude
                 If llpExists.Count <> 0 Then Throw New ArgumentException("This LatLonPoint is already defined" & vbCrLf & "in this instance of LatLonPolygon.")
                 Dim polygonList As New List(Of LatLonPoint)
-                For Each llPoint As LatLonPoint In _polygon
+                For Each llPoint As LatLonPoint In llp._polygon
                     polygonList.Add(llPoint)
                 Next llPoint
                 polygonList.Add(New LatLonPoint(locationLatitude, locationLongitude))
-                _polygon = polygonList.ToArray
+                llp._polygon = polygonList.ToArray
             Catch ex As Exception
                 Throw
             End Try

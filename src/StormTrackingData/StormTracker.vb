@@ -56,8 +56,8 @@ Namespace StormTrackingData
 
 #Region "Public Properties"
         ''' <summary>
-        ''' The worker's live list of towns and ETAs. It is replaced on each progress report and can
-        ''' be Nothing before the first match.
+        ''' The towns and ETAs as of the last progress report, a copy that the worker does not change.
+        ''' It is replaced on each report and can be Nothing before the first match.
         ''' </summary>
         Public ReadOnly Property Results As List(Of StormTrackingResults)
             Get
@@ -125,6 +125,8 @@ Namespace StormTrackingData
                                                                   .StormSize = stormDiameter,
                                                                   .SpeedInMPH = speedInMPH,
                                                                   .Mode = BGW_Instructions.ModeType.Method1}
+                ' With no radar time given, ETAs count from the clock at the start of the run.
+                radarTime = Now
 
                 ' Disposes the previous worker, which cannot be busy after the check above, before
                 ' a new one is assigned.
@@ -207,6 +209,7 @@ Namespace StormTrackingData
                                                                   .StormSize = stormDiameter,
                                                                   .SpeedInMPH = speedInMPH,
                                                                   .Mode = BGW_Instructions.ModeType.Method2}
+                radarTime = Now
 
                 Me.Dispose()
 
@@ -395,8 +398,8 @@ Namespace StormTrackingData
                         Dim unqETAs As IOrderedEnumerable(Of DateTime)
 
 
-                        ' Every ETA and evaluation time is an offset from radarTime. Only the
-                        ' Start_Linear overloads assign radarTime.
+                        ' Every ETA and evaluation time is an offset from radarTime, which every
+                        ' Start overload assigns.
                         _evaluationStartDT = radarTime
                         _evaluationLocation = bgwParams.StormOrigin
                         evaluationEndDT = _evaluationStartDT.AddMinutes(bgwParams.EvaluationMinutes)
@@ -471,10 +474,10 @@ Namespace StormTrackingData
                                         Exit For
                                     End If
                                     ' The percentage argument is always 0. Listeners read the
-                                    ' Shared _percentComplete instead. The list goes to the UI
-                                    ' thread as the same reference the worker keeps appending to,
-                                    ' and it is Nothing until the first match.
-                                    bgw.ReportProgress(0, stormArea_USLocations)
+                                    ' Shared _percentComplete instead. The UI thread gets a copy
+                                    ' of the list, which the worker goes on appending to, and
+                                    ' Nothing until the first match.
+                                    bgw.ReportProgress(0, stormArea_USLocations?.ToList())
                                     _currentCount += bgwParams.IncrementInMinutes
                                     ' VB's / operator yields a Double here, so 5 / 61 is about
                                     ' 0.082 rather than 0. On the last step _currentCount can pass
@@ -564,7 +567,7 @@ Namespace StormTrackingData
                                             Exit For
                                         End If
                                     End If
-                                    bgw.ReportProgress(0, stormArea_USLocations)
+                                    bgw.ReportProgress(0, stormArea_USLocations?.ToList())
                                     _currentCount += bgwParams.IncrementInMinutes
                                     _percentComplete = _currentCount / _totalCount
                                     _evaluationDistanceInMiles = Utilities.GetArcLengthDistance(bgwParams.StormOrigin, _evaluationLocation, Utilities.DistanceUnits.Miles)
@@ -686,7 +689,7 @@ Namespace StormTrackingData
                                             End If
                                         End If
                                     End If
-                                    bgw.ReportProgress(0, stormArea_USLocations)
+                                    bgw.ReportProgress(0, stormArea_USLocations?.ToList())
                                     _currentCount += bgwParams.IncrementInMinutes
                                     _percentComplete = _currentCount / _totalCount
                                     _evaluationDistanceInMiles = Utilities.GetArcLengthDistance(bgwParams.StormOrigin, _evaluationLocation, Utilities.DistanceUnits.Miles)
@@ -798,7 +801,7 @@ Namespace StormTrackingData
                                             End If
                                         End If
                                     End If
-                                    bgw.ReportProgress(0, stormArea_USLocations)
+                                    bgw.ReportProgress(0, stormArea_USLocations?.ToList())
                                     _currentCount += bgwParams.IncrementInMinutes
                                     _percentComplete = _currentCount / _totalCount
                                     _evaluationDistanceInMiles = Utilities.GetArcLengthDistance(bgwParams.StormOrigin, _evaluationLocation, Utilities.DistanceUnits.Miles)
@@ -869,7 +872,7 @@ Namespace StormTrackingData
         Private Sub bgw_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgw.ProgressChanged
             If e.UserState IsNot Nothing Then
                 ' A Nothing state is ignored, so Results keeps the last non-empty list. The list
-                ' assigned is the one the worker keeps filling.
+                ' assigned is a copy that the worker no longer changes.
                 _results = CType(e.UserState, List(Of StormTrackingResults))
             End If
             ' Raised on the thread that started the worker, which is the UI thread in a Windows

@@ -190,8 +190,8 @@ Namespace StormTrackingData
                                                    cityName:=node...<CityName>.Value,
                                                    stateFullName:=node...<StateFullName>.Value,
                                                    stateInitials:=node...<StateInitials>.Value,
-                                                   latitude:=CDbl(node...<Latitude>.Value),
-                                                   longitude:=CDbl(node...<Longitude>.Value)))
+                                                   latitude:=Xml.XmlConvert.ToDouble(node...<Latitude>.Value),
+                                                   longitude:=Xml.XmlConvert.ToDouble(node...<Longitude>.Value)))
                     Next
                     ' Reached only after every listing has been parsed, so a failure while reading
                     ' writes no partial copy.
