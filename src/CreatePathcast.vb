@@ -148,7 +148,6 @@ Public Class CreatePathcast
 
 			Dim errString As String = e.OperationException.StackTrace
 			Dim errMsg As String = e.OperationException.Message
-			Stop
 			MsgBox("An error has occured during pathcast calculations, please check input parameters." & vbNewLine & vbNewLine & _
 				   "heading = " & heading & vbNewLine & _
 				   "speed = " & velocity & vbNewLine & _

@@ -14,6 +14,11 @@ Public Class PSTC_Advanced
     Private useCurrent As Boolean = True
     Private showTrack As Boolean = False
     Private showPolygon As Boolean = False
+    ''' <summary>
+    ''' The vertices placed with Alt+Numpad1-5 once there is a motion, by number, so that each new
+    ''' processor keeps them.
+    ''' </summary>
+    Private placedVertices As New Dictionary(Of Integer, GeographicCoordinate)
 
     Private Sub MainWindow_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.TopMost = True
@@ -70,22 +75,27 @@ Public Class PSTC_Advanced
                     writePlacefile(True, True)
 
                 Case "300" 'ALT+NUMPAD1 - Place Polygon Vertex (1)
+                    If dataProcessor.ValidData Then placedVertices(1) = grlevelx.getLatLon()
                     dataProcessor.changePolygonVertex(1, grlevelx.getLatLon())
                     writePlacefile(True, True)
 
                 Case "400" 'ALT+NUMPAD2 - Place Polygon Vertex (2)
+                    If dataProcessor.ValidData Then placedVertices(2) = grlevelx.getLatLon()
                     dataProcessor.changePolygonVertex(2, grlevelx.getLatLon())
                     writePlacefile(True, True)
 
                 Case "500" 'ALT+NUMPAD3 - Place Polygon Vertex (3)
+                    If dataProcessor.ValidData Then placedVertices(3) = grlevelx.getLatLon()
                     dataProcessor.changePolygonVertex(3, grlevelx.getLatLon())
                     writePlacefile(True, True)
 
                 Case "600" 'ALT+NUMPAD4 - Place Polygon Vertex (4)
+                    If dataProcessor.ValidData Then placedVertices(4) = grlevelx.getLatLon()
                     dataProcessor.changePolygonVertex(4, grlevelx.getLatLon())
                     writePlacefile(True, True)
 
                 Case "700" 'ALT+NUMPAD5 - Place Polygon Vertex (5)
+                    If dataProcessor.ValidData Then placedVertices(5) = grlevelx.getLatLon()
                     dataProcessor.changePolygonVertex(5, grlevelx.getLatLon())
                     writePlacefile(True, True)
 
@@ -132,6 +142,9 @@ Public Class PSTC_Advanced
         dataProcessor = New StormDataProcessor(True, Coord1, Coord2, CDate(lbl_currentTime.Text), CDate(lbl_previousTime.Text), StormTrackDuration.Value, extent.Value, fanout.Value)
         'are data is validated bbefore filling dialog boxes
         If dataProcessor.ValidData = True Then
+            For Each vertex In placedVertices
+                dataProcessor.changePolygonVertex(vertex.Key, vertex.Value)
+            Next
             ' Assigning outside a control's Minimum/Maximum throws. The bearing must fall in 0–360
             ' and the speed in 0–999.
             stormMotion.Value = dataProcessor.getStormBearing()

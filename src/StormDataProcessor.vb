@@ -62,7 +62,7 @@ Public Class StormDataProcessor
         ' previousTime is not set here and keeps DateTime.MinValue.
         currentTime = d1
 
-        If ValidData() Then
+        If Not currentPos Is Nothing AndAlso Not previousPos Is Nothing Then
 
             Dim distance = getLatLonDistance(currentPos, previousPos)
             ' With the default endurance of 60 this is 0.25 hours, so 10 km between fixes gives 40
@@ -73,7 +73,9 @@ Public Class StormDataProcessor
             ' turns it round.
             stormMotion = getLatLonBearing(currentPos, previousPos)
 
-        Else
+        End If
+        ' Speed and bearing are checked once they are computed.
+        If Not ValidData() Then
             MsgBox("PSTC Basic Processor: Bad Input")
         End If
 
@@ -98,17 +100,18 @@ Public Class StormDataProcessor
         extent = e
         fanout = f
 
-        If ValidData() Then
+        If Not currentPos Is Nothing AndAlso Not previousPos Is Nothing Then
 
             Dim distance = getLatLonDistance(currentPos, previousPos)
             ' Current minus previous time in hours. Equal times divide by zero in Double and give
             ' infinity or NaN rather than an exception, and a previous time later than the current
-            ' one makes the speed negative.
+            ' one makes the speed negative; ValidData below rejects both.
             Dim timeSpan = getTimeSpan(d1, d2)
             stormVelocity = getVelocity(timeSpan, distance)
             stormMotion = getLatLonBearing(currentPos, previousPos)
 
-        Else
+        End If
+        If Not ValidData() Then
             MsgBox("PSTC Advanced Processor: Bad Input")
         End If
 
@@ -133,8 +136,8 @@ Public Class StormDataProcessor
                 ' rejected, because zero distance gives no speed or bearing.
                 If Not currentPos Is Nothing AndAlso Not previousPos Is Nothing _
                     AndAlso currentPos.ToString <> previousPos.ToString _
-                    AndAlso stormMotion >= 0 & stormMotion <= 360 _
-                    AndAlso stormVelocity > 0 & stormVelocity < 999 AndAlso endurance > 0 Then
+                    AndAlso stormMotion >= 0 AndAlso stormMotion <= 360 _
+                    AndAlso stormVelocity > 0 AndAlso stormVelocity < 999 AndAlso endurance > 0 Then
                     Return True
                 Else
                     Return False
@@ -237,10 +240,11 @@ Public Class StormDataProcessor
     Public Function getStormHeading() As Double
 
         ' Reverses the back-bearing into the direction of travel. Example: a back-bearing of 270
-        ' gives 450, reduced to 90. The result lies in (0, 360], so due north is 360.
+        ' gives 450, reduced to 90. The result lies in [0, 360), so due north is 0, the form the
+        ' storm track and the pathcast take.
         Dim heading As Double = stormMotion + 180
 
-        While heading > 360
+        While heading >= 360
             heading -= 360
         End While
 
@@ -361,10 +365,11 @@ Public Class StormDataProcessor
 
     ''' <summary>
     ''' vertex is converted from the string to an index 0 to 5 in the order set by createPolygon.
-    ''' Index 0 is ignored by getPolygon_String, which always uses currentPos.
+    ''' Index 0 is ignored by getPolygon_String, which always uses currentPos. Before there is a
+    ''' motion to build the polygon from, nothing is changed.
     ''' </summary>
     Public Function changePolygonVertex(ByVal vertex As String, ByVal geo As GeographicCoordinate)
-        polygon(vertex) = New LatLon(geo.getLat, geo.getLon)
+        If ValidData() Then getPolygon()(vertex) = New LatLon(geo.getLat, geo.getLon)
     End Function
 
     ''' <summary>

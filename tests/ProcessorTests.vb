@@ -22,6 +22,9 @@ Public Class ProcessorTests
                   Assert.InRange(polygon(3).Longitude, -97.21, -97.2)
                   basic.changePolygonVertex(3, New GeographicCoordinate(36.0, -97.0))
                   Assert.Contains("Text: 36, -97, 1, 3", basic.getPolygon_String())
+                  ' A duration of one point offset gives a track of one point.
+                  Dim shortTrack = New StormDataProcessor(True, current, earlier, now, now.AddMinutes(-15), 20, 15, 15).createStormTrack(20)
+                  Assert.Equal(1, shortTrack.Split(CChar(vbLf)).Count(Function(l) l.StartsWith("Icon: ")))
               End Sub)
     End Sub
 
@@ -33,6 +36,7 @@ Public Class ProcessorTests
                   Assert.False(New StormDataProcessor(True, current, earlier, now, now, 60, 15, 15).ValidData())
                   Assert.False(New StormDataProcessor(True, current, earlier, now.AddMinutes(-15), now, 60, 15, 15).ValidData())
                   Assert.False(New StormDataProcessor(False).ValidData())
+                  Assert.Equal(2, Messages.Where(Function(m) m = "PSTC Advanced Processor: Bad Input").Count)
               End Sub)
     End Sub
 End Class

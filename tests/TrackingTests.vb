@@ -66,6 +66,9 @@ Public Class TrackingTests
                   Dim advanced = PSTC_for_GRL3_GR2A.My.MyProject.Forms.PSTC_Advanced
                   Assert.Contains(Messages, Function(m) m.StartsWith("Please open the Product/Tilt Window"))
                   WaitUntil(Function() Placefile().Contains("Move Me to Storm"))
+                  ' A vertex key pressed before there is a motion changes nothing.
+                  Key("alt+KP_2")
+                  Pump(500)
                   Key("alt+z")
                   WaitUntil(Function() advanced.group_SMV.Enabled)
                   Assert.Equal(volume.ToString("HH:mm:ss"), CDate(advanced.lbl_currentTime.Text).ToString("HH:mm:ss"))
@@ -88,6 +91,8 @@ Public Class TrackingTests
                   WaitUntil(Function() Placefile().Contains("Text: 35.6, -97.3, 1, 1"))
                   advanced.btn_StormTrack.PerformClick()
                   Assert.DoesNotContain("BEGIN STORM TRACK", Placefile())
+                  Assert.Contains("Text: 35.6, -97.3, 1, 1", Placefile())
+                  Assert.DoesNotContain("Text: 35.4676, -97.5164, 1, 2", Placefile())
                   advanced.typeLine.Checked = True
                   Assert.Equal({50D, 45D}, {advanced.extent.Value, advanced.fanout.Value})
                   advanced.typeSingle.Checked = True
