@@ -19,6 +19,8 @@ Public Class PathcastDatabase
 
     Private Sub SaveAndExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveAndExitToolStripMenuItem.Click
         xmlExport.Text = "<ZipCodes>"
+        ' The CSV that the editor loads is written too, so saved locations are there next time.
+        Dim csvExport As New System.Text.StringBuilder
 
         ' The maximum matches the number of exported rows, which excludes the new-entry row.
         ProgressBar.Maximum = DataGridView1.Rows.Count - 1
@@ -27,14 +29,17 @@ Public Class PathcastDatabase
         ' real records.
         For i As Integer = 0 To DataGridView1.Rows.Count - 2
             ' Each grid row becomes one Listing. ZipCode, StateFullName and StateInitials are
-            ' always written empty.
-            xmlExport.AppendText("<Listing><ZipCode></ZipCode><CityName>" + DataGridView1.Rows(i).Cells("LocationName").Value + "</CityName>" + "<StateFullName>" + "</StateFullName>" + "<StateInitials>" + "</StateInitials>" + "<Latitude>" + DataGridView1.Rows(i).Cells("Latitude").Value + "</Latitude>" + "<Longitude>" + DataGridView1.Rows(i).Cells("Longitude").Value + "</Longitude>" + "</Listing>")
+            ' always written empty. The name is escaped, so "&" or "<" in it keeps the XML valid.
+            xmlExport.AppendText("<Listing><ZipCode></ZipCode><CityName>" + Security.SecurityElement.Escape(DataGridView1.Rows(i).Cells("LocationName").Value) + "</CityName>" + "<StateFullName>" + "</StateFullName>" + "<StateInitials>" + "</StateInitials>" + "<Latitude>" + DataGridView1.Rows(i).Cells("Latitude").Value + "</Latitude>" + "<Longitude>" + DataGridView1.Rows(i).Cells("Longitude").Value + "</Longitude>" + "</Listing>")
+            ' Latitude, longitude and the name in quotes, with any quote in it doubled.
+            csvExport.AppendLine(DataGridView1.Rows(i).Cells("Latitude").Value & "," & DataGridView1.Rows(i).Cells("Longitude").Value & ",""" & Replace(DataGridView1.Rows(i).Cells("LocationName").Value, """", """""") & """")
             ProgressBar.Increment(1)
         Next
 
         xmlExport.AppendText("</ZipCodes>")
 
         IO.File.WriteAllText(userSettings.getProgramFolder & "pstc_location_database.xml", xmlExport.Text)
+        IO.File.WriteAllText(userSettings.getProgramFolder & "pstc_location_database.csv", csvExport.ToString)
         IO.File.Delete(userSettings.getProgramFolder & "pstc_location_database.bin")
 
         MsgBox("Database successfully updated.")
@@ -77,8 +82,8 @@ Public Class PathcastDatabase
 
     Private Function UpdateDatabase(FilePath As String, overwrite As Boolean)
         ProgressBar.Maximum = System.IO.File.ReadAllLines(FilePath).Length
-
-        If overwrite Then DataGridView1.Rows.Clear()
+        ' Rows are read first, so a file that can't be parsed leaves the table as it was.
+        Dim rows As New List(Of String())
 
         Try
             Using CsvParser As New TextFieldParser(FilePath)
@@ -96,11 +101,16 @@ Public Class PathcastDatabase
 
                 ' CSV fields fill the columns in order, so each line must be latitude, longitude,
                 ' name.
-                DataGridView1.Rows.Add(currentRow)
+                rows.Add(currentRow)
 
                 ProgressBar.Increment(1)
             End While
             End Using
+
+            If overwrite Then DataGridView1.Rows.Clear()
+            For Each row In rows
+                DataGridView1.Rows.Add(row)
+            Next
 
             numOfRecords.Text = "Total Records: " & FormatNumber(DataGridView1.Rows.Count - 1, 0)
 

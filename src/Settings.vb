@@ -44,8 +44,13 @@ Public Class Settings
         getUserSettings()
 
         ' The offset label is a string that VB converts to Double for AddHours. With a clock of
-        ' 18:30, an offset of "-5" and format "HHmm", this gives "1330".
-        CurrentFormat.Text = Now.AddHours(utcOffset.Text).ToString(TimeFormat.Text)
+        ' 18:30, an offset of "-5" and format "HHmm", this gives "1330". A bad saved format shows
+        ' "invalid format", as TimeFormat_TextChanged does.
+        Try
+            CurrentFormat.Text = Now.AddHours(utcOffset.Text).ToString(TimeFormat.Text)
+        Catch ex As Exception
+            CurrentFormat.Text = "invalid format"
+        End Try
         ' {0} is the time and {1} a sample city. Replace is used instead of String.Format, so
         ' stray braces cannot throw. "{0}  {1}" becomes "1330  Atlanta".
         pathcastPreview.Text = pathcastOutputFormat.Text.Replace("{0}", CurrentFormat.Text).Replace("{1}", "Atlanta")
@@ -102,43 +107,48 @@ Public Class Settings
         ProgressBar1.Maximum = count
 
         If CheckBox1.Checked = True Then
-            ' Each existing file is deleted first because DownloadFile without an overwrite
-            ' argument throws when the destination exists.
+            ' Each file is fetched to a .part file first, and the existing file is replaced only
+            ' once the download is complete, so a failed download leaves it in place.
+            My.Computer.Network.DownloadFile(ProgramServer & "pstc_placefile.txt", ProgramFolder & "pstc_placefile.txt.part", "", "", False, 100000, True)
             If My.Computer.FileSystem.FileExists(ProgramFolder & "pstc_placefile.txt") Then
                 My.Computer.FileSystem.DeleteFile(ProgramFolder & "pstc_placefile.txt")
             End If
-            My.Computer.Network.DownloadFile(ProgramServer & "pstc_placefile.txt", ProgramFolder & "pstc_placefile.txt")
+            My.Computer.FileSystem.MoveFile(ProgramFolder & "pstc_placefile.txt.part", ProgramFolder & "pstc_placefile.txt")
             ProgressBar1.Value += 1
         End If
 
         'Download MapMarker.png
         If CheckBox2.Checked = True Then
+            My.Computer.Network.DownloadFile(ProgramServer & "MapMarker.png", ProgramFolder & "MapMarker.png.part", "", "", False, 100000, True)
             If My.Computer.FileSystem.FileExists(ProgramFolder & "MapMarker.png") Then
                 My.Computer.FileSystem.DeleteFile(ProgramFolder & "MapMarker.png")
             End If
-            My.Computer.Network.DownloadFile(ProgramServer & "MapMarker.png", ProgramFolder & "MapMarker.png")
+            My.Computer.FileSystem.MoveFile(ProgramFolder & "MapMarker.png.part", ProgramFolder & "MapMarker.png")
             ProgressBar1.Value += 1
         End If
 
         'Download pstc_location_database.xml
         If CheckBox3.Checked = True Then
+            My.Computer.Network.DownloadFile(ProgramServer & "pstc_location_database.xml", ProgramFolder & "pstc_location_database.xml.part", "", "", False, 100000, True)
             If My.Computer.FileSystem.FileExists(ProgramFolder & "pstc_location_database.xml") Then
                 My.Computer.FileSystem.DeleteFile(ProgramFolder & "pstc_location_database.xml")
             End If
-            My.Computer.Network.DownloadFile(ProgramServer & "pstc_location_database.xml", ProgramFolder & "pstc_location_database.xml")
+            My.Computer.FileSystem.MoveFile(ProgramFolder & "pstc_location_database.xml.part", ProgramFolder & "pstc_location_database.xml")
             ProgressBar1.Value += 1
+            My.Computer.Network.DownloadFile(ProgramServer & "pstc_location_database.csv", ProgramFolder & "pstc_location_database.csv.part", "", "", False, 100000, True)
             If My.Computer.FileSystem.FileExists(ProgramFolder & "pstc_location_database.csv") Then
                 My.Computer.FileSystem.DeleteFile(ProgramFolder & "pstc_location_database.csv")
             End If
-            My.Computer.Network.DownloadFile(ProgramServer & "pstc_location_database.csv", ProgramFolder & "pstc_location_database.csv")
+            My.Computer.FileSystem.MoveFile(ProgramFolder & "pstc_location_database.csv.part", ProgramFolder & "pstc_location_database.csv")
             ProgressBar1.Value += 1
         End If
 
         If CheckBox4.Checked = True Then
+            My.Computer.Network.DownloadFile(ProgramServer & "configuration.xml", ProgramFolder & "configuration.xml.part", "", "", False, 100000, True)
             If My.Computer.FileSystem.FileExists(ProgramFolder & "configuration.xml") Then
                 My.Computer.FileSystem.DeleteFile(ProgramFolder & "configuration.xml")
             End If
-            My.Computer.Network.DownloadFile(ProgramServer & "configuration.xml", ProgramFolder & "configuration.xml")
+            My.Computer.FileSystem.MoveFile(ProgramFolder & "configuration.xml.part", ProgramFolder & "configuration.xml")
             ProgressBar1.Value += 1
             ' Reloads the fields from the freshly downloaded configuration.
             getUserSettings()
@@ -149,12 +159,12 @@ Public Class Settings
     ''' <summary>
     ''' Reads configuration.xml element by element by name, so a repeated element leaves its last
     ''' value. Any exception, such as a missing file, a non-numeric value or a number outside a
-    ''' control's Minimum/Maximum, stops the reading silently. Fields not yet reached keep their
-    ''' previous values.
+    ''' control's Minimum/Maximum, stops the reading silently; the file is closed either way.
+    ''' Fields not yet reached keep their previous values.
     ''' </summary>
     Private Function getUserSettings()
+        Dim reader As XmlReader = Nothing
         Try
-            Dim reader As XmlReader
             reader = New XmlTextReader(ProgramFolder & "\configuration.xml")
             Do While (reader.Read())
                 Select Case reader.NodeType
@@ -235,21 +245,24 @@ Public Class Settings
                         End If
                 End Select
             Loop
-            reader.Close()
         Catch ex As Exception
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
     End Function
     ''' <summary>
     ''' Both Save buttons share this handler, which rewrites the whole file from every tab. TimeZone
-    ''' needs a selected item; typed text alone leaves SelectedItem as Nothing. Any failure ends in
-    ''' the Catch message.
+    ''' needs a selected item; typed text alone leaves SelectedItem as Nothing, and then the file is
+    ''' not opened. Any failure ends in the Catch message, and the writer is closed either way.
     ''' </summary>
     Private Sub SaveSettings_Click(sender As Object, e As EventArgs) Handles SaveSettings1.Click, SaveSettings2.Click
+        Dim xw As XmlWriter = Nothing
         Try
-            Dim xw As XmlWriter
             Dim xws As XmlWriterSettings
             xws = New System.Xml.XmlWriterSettings
             xws.Indent = True
+            ' Read before the file is opened and emptied, so a missing time zone leaves it as it was.
+            Dim zone As String = TimeZone.SelectedItem.ToString
 
             xw = XmlWriter.Create(ProgramFolder & "configuration.xml", xws)
             With xw
@@ -260,7 +273,7 @@ Public Class Settings
                 .WriteStartElement("TimeSettings")
 
                 .WriteStartElement("timeZone")
-                .WriteString(TimeZone.SelectedItem.ToString)
+                .WriteString(zone)
                 .WriteEndElement()
 
                 .WriteStartElement("offset")
@@ -351,6 +364,8 @@ Public Class Settings
 
         Catch ex As Exception
             MsgBox("Unable to produce user settings. " & ProgramFolder & "configuration.xml was already in use. Please try again.")
+        Finally
+            If xw IsNot Nothing Then xw.Close()
         End Try
     End Sub
     ''' <summary>

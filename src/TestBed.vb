@@ -80,7 +80,9 @@ Public Class TestBed
                     Next
 
                     Dim enumerator As ChildWindowsEnumerator = New ChildWindowsEnumerator()
-                    ' Only the first window listed for the process has its children shown.
+                    ' Only the first window listed for the process has its children shown; a process
+                    ' with no titled window has none to show.
+                    If participatingWindowsList.Count = 0 Then Continue For
                     For Each window As ApiWindow In enumerator.GetChildWindows(participatingWindowsList.Keys(0))
 
                         Dim theHWnd As String = window.hWnd.ToString

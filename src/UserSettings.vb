@@ -36,10 +36,11 @@ Public Class UserSettings
     Public Function getUserSettings()
         ' With no file, nothing is read and every getter returns its default.
         If My.Computer.FileSystem.FileExists(ProgramFolder & "configuration.xml") Then
+            Dim xmlRd As XmlReader = Nothing
             Try
                 ' DTD content is skipped rather than rejected, so a file that has a DOCTYPE
                 ' still loads.
-                Dim xmlRd As XmlReader = New XmlTextReader(ProgramFolder & "configuration.xml") With {.DtdProcessing = DtdProcessing.Ignore}
+                xmlRd = New XmlTextReader(ProgramFolder & "configuration.xml") With {.DtdProcessing = DtdProcessing.Ignore}
                 While xmlRd.Read
                     Select Case xmlRd.NodeType
                         Case XmlNodeType.Element
@@ -117,9 +118,10 @@ Public Class UserSettings
                             End If
                     End Select
                 End While
-                xmlRd.Close()
             Catch ex As Exception
 
+            Finally
+                If xmlRd IsNot Nothing Then xmlRd.Close()
             End Try
         End If
     End Function

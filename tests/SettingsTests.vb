@@ -32,6 +32,11 @@ Public Class SettingsTests
         RunUi(Sub()
                   Dim settings = OpenSettings(Function(s) s.StormTrackConfiguration)
                   Assert.Equal("UNREGISTERED", settings.lbl_user.Text)
+                  ' With no time zone selected nothing is saved, and the file stays as it was.
+                  settings.TimeZone.SelectedIndex = -1
+                  settings.SaveSettings1.PerformClick()
+                  Assert.StartsWith("Unable to produce user settings.", Messages.Last)
+                  Assert.Contains("<timeZone>Zulu Time (UTC)</timeZone>", File.ReadAllText(ProgramFolder & "configuration.xml"))
                   Assert.Equal("HHmm", settings.TimeFormat.Text)
                   Assert.Equal(DateTime.Now.ToString("HHmm") & "  Atlanta", settings.pathcastPreview.Text)
                   settings.TimeZone.SelectedItem = "Central (UTC-06)"
@@ -124,7 +129,7 @@ Public Class SettingsTests
                   Assert.Equal("Database successfully loaded. 40 records found.", Messages.Last)
                   editor.newLat.Value = 35.9
                   editor.newLon.Value = -97.6
-                  editor.newLocation.Text = "Cashion"
+                  editor.newLocation.Text = "Cashion & Kingfisher"
                   editor.AddLocation.PerformClick()
                   Assert.Equal("Total Records: 41", editor.numOfRecords.Text)
                   editor.SaveAndExitToolStripMenuItem.PerformClick()
@@ -132,7 +137,12 @@ Public Class SettingsTests
               End Sub)
         Assert.False(File.Exists(ProgramFolder & "pstc_location_database.bin"))
         Dim found = StormTrackingData.USLocations.GetLocationsWithinStatedDistance(New StormTrackingData.LatLon(35.9, -97.6), 1)
-        Assert.Equal("Cashion", found.Single().CityName)
+        Assert.Equal("Cashion & Kingfisher", found.Single().CityName)
+        ' The editor opens again with the location added.
+        RunUi(Sub()
+                  OpenSettings(Function(s) s.PathcastConfiguration).DatabaseEditor.PerformClick()
+                  Assert.Equal("Database successfully loaded. 41 records found.", Messages.Last)
+              End Sub)
     End Sub
 
     <Fact>

@@ -66,6 +66,11 @@ Public Class ViewerTests
                   Assert.Contains("gr2analyst's process ID is " & id, text)
                   Assert.Contains("GR2Analyst - KTLX", text)
                   Assert.Contains("35.3, -97.4    msctls_statusbar32", text)
+                  ' A process with no titled window has no windows listed, and no other program's.
+                  Viewer("start grlevel3 """"")
+                  bed.TextBox1.Text = "grlevel3"
+                  bed.Button1.PerformClick()
+                  Assert.DoesNotContain("GR2Analyst", bed.RichTextBox1.Text)
               End Sub)
     End Sub
 

@@ -102,6 +102,7 @@ int EnumWindows(enum_proc proc, int lparam)
 int EnumChildWindows(void *parent, enum_proc proc, int lparam)
 {
     long hwnd = (long)parent;
+    if (!hwnd) return EnumWindows(proc, lparam); /* as Windows does for a null parent */
     if ((hwnd % 8 == 1 || hwnd % 8 == 3) && window_exists(hwnd + 1)) proc((void *)(hwnd + 1), lparam);
     return 1;
 }
