@@ -86,8 +86,7 @@ Namespace StormTrack
         ''' </summary>
         Public Shared Function GetPlaceFileString(tllList As List(Of TrackingLatLon), format As TimeFormat) As String
             Dim sb As New System.Text.StringBuilder
-            Dim settings As New UserSettings
-            settings = MainMenu.userSettings
+            Dim settings As UserSettings = MainMenu.userSettings
             If tllList Is Nothing Then
                 Debugger.Break()
                 Throw New ArgumentNullException("The collection of TrackingLatLon cannot be null.")
@@ -131,8 +130,8 @@ Namespace StormTrack
                 For Each tll As TrackingLatLon In tllList
                     sb.AppendLine(String.Format("Object: {0}, {1}", tll.Latitude_String, tll.Longitude_String))
                     ' The formatted arrival time is written twice, once as the visible label and
-                    ' once as the hover text. AddHours(0) leaves the time unchanged.
-                    sb.AppendLine("Text: 25, -30, 1, " & tll.DateTimeOfOccurrence.AddHours(0).ToString(settings.getTimeFormat) & ", Estimated Position @ " & tll.DateTimeOfOccurrence.AddHours(0).ToString(settings.getTimeFormat))
+                    ' once as the hover text.
+                    sb.AppendLine("Text: 25, -30, 1, " & tll.DateTimeOfOccurrence.ToString(settings.getTimeFormat) & ", Estimated Position @ " & tll.DateTimeOfOccurrence.ToString(settings.getTimeFormat))
                     sb.AppendLine("End:")
                 Next
                 .AppendLine("; --- END ETA POINTS ---")
@@ -315,7 +314,7 @@ Namespace StormTrack
         ''' Returns one point per increment, each stamped with its projected time. Increment must be
         ''' from 1 to 60 minutes.
         ''' </summary>
-        Public Shared Function TrackLocations(originLatitudeDegrees As Double, originLongitudeDegrees As Double, speedKTS As Double, bearingDegrees As Double, minutesDuration As Integer, increment As Integer) As List(Of TrackingLatLon)
+        Public Shared Function TrackLocations(originLatitudeDegrees As Double, originLongitudeDegrees As Double, speedMPH As Double, bearingDegrees As Double, minutesDuration As Integer, increment As Integer) As List(Of TrackingLatLon)
             Dim tllList As List(Of TrackingLatLon) = Nothing
             Dim ll As LatLon
             If minutesDuration <= 0 Then Throw New ArgumentOutOfRangeException("Minutes Duration", "Must be a positive value.")
@@ -324,33 +323,31 @@ Namespace StormTrack
             ' The start time defaults to the clock, but the displayed time on whichever form is
             ' visible replaces it. CDate throws if that label cannot be parsed.
             Dim originalDT As DateTime = Now()
-            Dim newDateTime As DateTime = Now()
+            Dim newDateTime As DateTime
             If PSTC_Basic.Visible = True Then
                 originalDT = CDate(PSTC_Basic.lbl_currentTime.Text)
             ElseIf PSTC_Advanced.Visible = True Then
                 originalDT = CDate(PSTC_Advanced.lbl_currentTime.Text)
             End If
             newDateTime = originalDT
-            With newDateTime
-                ' Yields ceiling(minutesDuration / increment) points, and the last one can land
-                ' past the duration. For example, 60 minutes in steps of 15 gives points at +15,
-                ' +30, +45 and +60. 50 minutes in steps of 15 also gives four points, the last at
-                ' +60.
-                For i As Integer = 1 To minutesDuration Step increment
-                    newDateTime = newDateTime.AddMinutes(increment)
-                    Dim ts As TimeSpan = newDateTime - originalDT
-                    ' Each point is projected from the origin using the total elapsed time, not
-                    ' from the previous point, so rounding errors do not build up along the track.
-                    ' A heading of 360 (due north) is passed as 0, the form GetDestinationLocation takes.
-                    ll = DetermineLocation(originLatitudeDegrees, originLongitudeDegrees, speedKTS, bearingDegrees Mod 360, ts.TotalMinutes)
-                    ' The loop always runs at least once, because minutesDuration is at least 1. A
-                    ' successful call therefore never returns Nothing.
-                    If tllList Is Nothing Then tllList = New List(Of TrackingLatLon)
-                    ' If GetDestinationLocation rejected its input, ll is Nothing and this line
-                    ' throws NullReferenceException.
-                    tllList.Add(New TrackingLatLon(ll.Latitude, ll.Longitude, newDateTime))
-                Next i
-            End With
+            ' Yields ceiling(minutesDuration / increment) points, and the last one can land
+            ' past the duration. For example, 60 minutes in steps of 15 gives points at +15,
+            ' +30, +45 and +60. 50 minutes in steps of 15 also gives four points, the last at
+            ' +60.
+            For i As Integer = 1 To minutesDuration Step increment
+                newDateTime = newDateTime.AddMinutes(increment)
+                Dim ts As TimeSpan = newDateTime - originalDT
+                ' Each point is projected from the origin using the total elapsed time, not
+                ' from the previous point, so rounding errors do not build up along the track.
+                ' A heading of 360 (due north) is passed as 0, the form GetDestinationLocation takes.
+                ll = DetermineLocation(originLatitudeDegrees, originLongitudeDegrees, speedMPH, bearingDegrees Mod 360, ts.TotalMinutes)
+                ' The loop always runs at least once, because minutesDuration is at least 1. A
+                ' successful call therefore never returns Nothing.
+                If tllList Is Nothing Then tllList = New List(Of TrackingLatLon)
+                ' If GetDestinationLocation rejected its input, ll is Nothing and this line
+                ' throws NullReferenceException.
+                tllList.Add(New TrackingLatLon(ll.Latitude, ll.Longitude, newDateTime))
+            Next i
             Return tllList
         End Function
 
@@ -406,11 +403,11 @@ Namespace StormTrack
         End Function
 
         Public Shared Function DegreesToRadians(degrees As Double) As Double
-            Return degrees * 0.017453292519943295 ' (PI/180)
+            Return degrees * (Math.PI / 180.0)
         End Function
 
         Public Shared Function RadiansToDegrees(radians As Double) As Double
-            Return radians * 57.295779513082323 ' (180/PI)
+            Return radians * (180.0 / Math.PI)
         End Function
 
         ''' <summary>
