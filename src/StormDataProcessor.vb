@@ -34,8 +34,8 @@ Public Class StormDataProcessor
     ''' Used only by getNewLatLon.
     ''' </summary>
     Private Const earthRadiusKM = 6378.1 ' Earth's radius in KM
-    Private Const nauticalMilesPerKM As Double = 1.852
-    Private Const milesPerKM As Double = 1.609344
+    Private Const kmPerNauticalMile As Double = 1.852
+    Private Const kmPerMile As Double = 1.609344
 #End Region
 
 #Region "Public Constructors"
@@ -308,7 +308,6 @@ Public Class StormDataProcessor
         Dim pointB, pointC, pointD, pointE, pointF As GeographicCoordinate
 
         Dim heading As Double = getStormHeading()
-        Dim velocity As Double = stormVelocity
         Dim separation1 As Double = stormVelocity * getEndurance_Hours()
         Dim separation2 As Double = extent / 2
         Dim separation3 As Double = fanout
@@ -441,12 +440,11 @@ Public Class StormDataProcessor
         'Returns the distance between the third and fifth points in the Storm's Statistical Bias Polygon.
         'This is an approximate measure of area covered by the storms footprint.
 
-        Dim pointB, pointD As GeographicCoordinate
-        ' Indexes 2 and 4 are the far corners C and E, whatever the local names say.
-        pointB = New GeographicCoordinate(polygon(2).Latitude, polygon(2).Longitude)
-        pointD = New GeographicCoordinate(polygon(4).Latitude, polygon(4).Longitude)
+        Dim pointC, pointE As GeographicCoordinate
+        pointC = New GeographicCoordinate(polygon(2).Latitude, polygon(2).Longitude)
+        pointE = New GeographicCoordinate(polygon(4).Latitude, polygon(4).Longitude)
 
-        Return getLatLonDistance(pointB, pointD)
+        Return getLatLonDistance(pointC, pointE)
 
     End Function
 #End Region
@@ -473,7 +471,7 @@ Public Class StormDataProcessor
 
         'Coverts Miles To Kilometers
 
-        Return miles * milesPerKM
+        Return miles * kmPerMile
 
     End Function
 
@@ -481,7 +479,7 @@ Public Class StormDataProcessor
 
         'Converts Kilometers To Miles
 
-        Return kilometers / milesPerKM
+        Return kilometers / kmPerMile
 
     End Function
 
@@ -489,7 +487,7 @@ Public Class StormDataProcessor
 
         'Converts Kilometers To Nautical Miles
 
-        Return kilometers / nauticalMilesPerKM
+        Return kilometers / kmPerNauticalMile
 
     End Function
 
@@ -497,7 +495,7 @@ Public Class StormDataProcessor
 
         'Coverts Nautical Miles To Kilometers
 
-        Return NM * nauticalMilesPerKM
+        Return NM * kmPerNauticalMile
 
     End Function
 
