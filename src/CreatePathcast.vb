@@ -11,7 +11,7 @@ Public Class CreatePathcast
 	Private WithEvents stormTracker As StormTrackingData.StormTracker
 	Private userSettings As New UserSettings
 
-	Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub CreatePathcast_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Me.DoubleBuffered = True
 		btn_Cancel.Enabled = False
 		' Replaces the default settings with those from the main menu, so the time format, colours
@@ -46,15 +46,13 @@ Public Class CreatePathcast
 
 	Private Sub btn_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Start.Click
 		If dataProcessor.ValidData Then
-			Dim ResultPoint As New GeographicCoordinate(dataProcessor.getCurrentPos().ToString)
-			Dim time As Date = Nothing
-			time = dataProcessor.getCurrentTime
+			Dim time As Date = dataProcessor.getCurrentTime
 			Dim heading As Double = dataProcessor.getStormHeading
 			Dim velocity As Double = dataProcessor.getStormVelocity_MPH
 			Dim fullCircle As Double = dataProcessor.getExtent_MI
 			Dim fullCircleEndurance As Double = dataProcessor.getEndurance_Minutes
 			Dim accuracy As Integer = 1
-			Dim BoundingPolygon As New List(Of StormTrackingData.LatLon)
+			Dim BoundingPolygon As List(Of StormTrackingData.LatLon)
 
 			' Fewer than six points is treated as no bounding polygon yet, so one is built before
 			' the run starts. The first point of the polygon is passed to the tracker as the start
@@ -137,7 +135,7 @@ Public Class CreatePathcast
 			Dim fullCircle As Double = dataProcessor.getExtent_MI
 			Dim fullCircleEndurance As Double = dataProcessor.getEndurance_Minutes
 			Dim accuracy As Integer = 1
-			Dim polygon As New List(Of StormTrackingData.LatLon)
+			Dim polygon As List(Of StormTrackingData.LatLon)
 			' On failure the same inputs are read again so they can be shown with the error. This
 			' may build the polygon if none exists.
 			If dataProcessor.getPolygon.Count < 6 Then
@@ -192,7 +190,7 @@ Public Class CreatePathcast
 		'## rep green 
 		'## rep blue
 
-		Dim colorRGB() = rgbString.Split(CChar(" "))
+		Dim colorRGB() = rgbString.Split(" "c)
 		Return Color.FromArgb(CInt(colorRGB(0)), CInt(colorRGB(1)), CInt(colorRGB(2)))
 	End Function
 
