@@ -20,7 +20,7 @@ Public Class PSTC_Advanced
     ''' </summary>
     Private placedVertices As New Dictionary(Of Integer, GeographicCoordinate)
 
-    Private Sub MainWindow_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub PSTC_Advanced_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.TopMost = True
         MainMenu.Hide()
         ' The main menu's settings replace the instance created with this form.
@@ -46,7 +46,7 @@ Public Class PSTC_Advanced
 
         GetCursorLatLon.Start()
     End Sub
-    Private Sub MainWindow_Closing(sender As Object, e As EventArgs) Handles Me.Closing
+    Private Sub PSTC_Advanced_Closing(sender As Object, e As EventArgs) Handles Me.Closing
         Me.TopMost = False
         MainMenu.Show()
     End Sub

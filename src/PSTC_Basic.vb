@@ -17,10 +17,10 @@ Public Class PSTC_Basic
         Me.TopMost = True
         MainMenu.Hide()
         userSettings = MainMenu.userSettings
-        ' &H64 and &HC8 are ids 100 and 200, the WParam values matched as strings in WndProc.
+        ' Ids 100 and 200 are the WParam values matched as strings in WndProc.
         ' Alt+Z locks the current position and Alt+X finishes.
-        RegisterHotKey(Me.Handle, &H64, MOD_ALT, Asc("Z"))
-        RegisterHotKey(Me.Handle, &HC8, MOD_ALT, Asc("X"))
+        RegisterHotKey(Me.Handle, 100, MOD_ALT, Asc("Z"))
+        RegisterHotKey(Me.Handle, 200, MOD_ALT, Asc("X"))
         GetCursorLatLon.Start()
     End Sub
     Private Sub PSTC_Closing(sender As Object, e As EventArgs) Handles MyBase.Closing

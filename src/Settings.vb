@@ -35,7 +35,7 @@ Public Class Settings
             reader.Close()
         End If
 
-        ' The main menu is hidden while this form is open and shown again in PSTC_Closing.
+        ' The main menu is hidden while this form is open and shown again in Settings_Closing.
         MainMenu.Hide()
 
         ' Fonts are listed before the settings are read, so the font names from the file can match
@@ -59,7 +59,7 @@ Public Class Settings
         Label22.Text = pathcastPreview.Text
 
     End Sub
-    Private Sub PSTC_Closing(sender As Object, e As EventArgs) Handles Me.Closing
+    Private Sub Settings_Closing(sender As Object, e As EventArgs) Handles Me.Closing
         Me.TopMost = False
         MainMenu.Show()
     End Sub
@@ -453,7 +453,7 @@ Public Class Settings
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         System.Diagnostics.Process.Start("https://docs.microsoft.com/en-us/dotnet/standard/base-types/standard-date-and-time-format-strings")
     End Sub
-    Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles pointOffset.ValueChanged
+    Private Sub pointOffset_ValueChanged(sender As Object, e As EventArgs) Handles pointOffset.ValueChanged
         ' Fires on every change, including values loaded from the file, so a saved value of 20 or
         ' more shows the warning when the form opens.
         If pointOffset.Value >= 20 Then

@@ -54,7 +54,7 @@ Public Class TestBed
     Private dictWindows As New Dictionary(Of IntPtr, String)
     Private currentProcessID As Integer
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub TestBed_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim GrxConnect As New GRX_Connection("gr2analyst", 0)
         Me.Location = New Point(Screen.PrimaryScreen.WorkingArea.Width / 2 - Me.Width / 2, Screen.PrimaryScreen.WorkingArea.Height / 2 - Me.Height / 2)
     End Sub
