@@ -58,13 +58,13 @@ Public Class PathcastDatabase
         Dim Result As DialogResult = dlg.ShowDialog()
 
         If Result = DialogResult.OK Then
-            Dim Response As Integer
+            Dim Response As DialogResult
             Response = MessageBox.Show("Do you want to overwrite the existing location database?", "PSTC Database Overwrite Warning", MessageBoxButtons.YesNoCancel)
-            ' MessageBox returns 7 for No and 6 for Yes. No merges the chosen file into the
-            ' current rows, Yes replaces them, and Cancel leaves the table untouched.
-            If Response = 7 Then
+            ' No merges the chosen file into the current rows, Yes replaces them, and Cancel
+            ' leaves the table untouched.
+            If Response = DialogResult.No Then
                 UpdateDatabase(dlg.FileName, False)
-            ElseIf Response = 6 Then
+            ElseIf Response = DialogResult.Yes Then
                 UpdateDatabase(dlg.FileName, True)
             End If
         End If
