@@ -36,7 +36,7 @@ Public NotInheritable Class Utilities
     ''' </summary>
     ''' <value>Read-Only</value>
     ''' <returns>A path String</returns>
-    Friend Shared ReadOnly ZipCodeURL As String = userSettings.getProgramFolder() & "pstc_location_database.xml"
+    Friend Shared ReadOnly LocationsXmlFilePath As String = userSettings.getProgramFolder() & "pstc_location_database.xml"
 #End Region
 
     ''' <summary>

@@ -15,7 +15,7 @@ Namespace StormTrackingData
         Private _latitude As Double
 
         ''' <summary>
-        ''' Private, so instances are only created while Initialize reads the online listing.
+        ''' Private, so instances are only created while Initialize reads the location database.
         ''' </summary>
         Private Sub New(zipCode As String, cityName As String, stateFullName As String, stateInitials As String,
                         latitude As Double, longitude As Double)
@@ -149,8 +149,7 @@ Namespace StormTrackingData
             Return locations
         End Function
         Public Overrides Function ToString() As String
-            Dim retBuilder = String.Format("{0} (Latitude: {1} / Longitude: {2})", FullName, Latitude_String, Longitude_String)
-            Return retBuilder
+            Return String.Format("{0} (Latitude: {1} / Longitude: {2})", FullName, Latitude_String, Longitude_String)
         End Function
         Public Overloads Function ToString(prefaceSpaces As Integer) As String
             Dim retBuilder As New System.Text.StringBuilder
@@ -179,12 +178,12 @@ Namespace StormTrackingData
                     .Clear()
                     .TrimExcess()
                 End With
-                ' The local copy always wins, so the online listing is read only when no saved
+                ' The local copy always wins, so the XML database is read only when no saved
                 ' file exists yet.
                 If My.Computer.FileSystem.FileExists(Utilities.LocationsBinaryFilePath) Then
                     zcList = DirectCast(Utilities.LoadBinaryData(Utilities.LocationsBinaryFilePath), List(Of USLocations))
                 Else
-                    Dim usTable As XElement = XElement.Load(Utilities.ZipCodeURL)
+                    Dim usTable As XElement = XElement.Load(Utilities.LocationsXmlFilePath)
                     For Each node In usTable.Descendants("Listing")
                         zcList.Add(New USLocations(zipCode:=node...<ZipCode>.Value,
                                                    cityName:=node...<CityName>.Value,
