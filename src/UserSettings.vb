@@ -1,4 +1,4 @@
-Imports System.Io
+Imports System.IO
 Imports System.Xml
 
 ''' <summary>
